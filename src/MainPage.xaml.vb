@@ -39,7 +39,7 @@ Partial Public NotInheritable Class MainPage
         AppBar1.Content = content
     End Sub
     Private Sub clickButton(clickSender As Object, clickArgs As RoutedEventArgs)
-        Dim siteIndex = CType(clickSender, Button).Tag
+        Dim siteIndex As Integer = CType(clickSender, Button).Tag
         ' A missing url attribute, or a value that is not an absolute address, throws here.
         WebBrowser1.Navigate(New Uri(xmldoc.Descendants("サイト名")(siteIndex).Attribute("url").Value))
     End Sub

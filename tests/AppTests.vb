@@ -16,6 +16,7 @@ Public Class AppTests
             app.StandardInput.Close()
             Dim output = app.StandardOutput.ReadToEnd()
             app.WaitForExit()
+            Directory.Delete(folder, True)
             Return output.Split(Environment.NewLine, StringSplitOptions.RemoveEmptyEntries)
         End Using
     End Function

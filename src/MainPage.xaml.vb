@@ -23,7 +23,7 @@ Partial Public NotInheritable Class MainPage
         content.Orientation = Orientation.Horizontal
         ' Buttons follow the document order of サイト名 elements, and each Tag stores a running count
         ' as text, which clickButton uses to find the matching element again.
-        For Each item In (From q In xmldoc.Descendants("サイト名") Where q IsNot Nothing)
+        For Each item In xmldoc.Descendants("サイト名")
             Dim siteButton As New Button
             With siteButton
                 .Width = 150
